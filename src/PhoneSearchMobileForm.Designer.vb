@@ -133,7 +133,7 @@ Partial Class PhoneSearchMobileForm
         '
         Me.cmdSearch.Location = New System.Drawing.Point(7, 54)
         Me.cmdSearch.Name = "cmdSearch"
-        Me.cmdSearch.Size = New System.Drawing.Size(208, 20)
+        Me.cmdSearch.Size = New System.Drawing.Size(208, 22)
         Me.cmdSearch.TabIndex = 5
         Me.cmdSearch.Text = "Search"
         '
