@@ -630,4 +630,160 @@ Namespace LiveSearch
         End Property
     End Class
     
+    <System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://schemas.microsoft.com/MSNSearch/2005/09/fex"),  _
+     System.Diagnostics.DebuggerStepThrough()>  _
+    Public Class Location
+        
+        Private latitudeField As Double
+        
+        Private longitudeField As Double
+        
+        Private radiusField As Double
+        
+        Public Property Latitude() As Double
+            Get
+                Return Me.latitudeField
+            End Get
+            Set
+                Me.latitudeField = value
+            End Set
+        End Property
+        
+        Public Property Longitude() As Double
+            Get
+                Return Me.longitudeField
+            End Get
+            Set
+                Me.longitudeField = value
+            End Set
+        End Property
+        
+        Public Property Radius() As Double
+            Get
+                Return Me.radiusField
+            End Get
+            Set
+                Me.radiusField = value
+            End Set
+        End Property
+    End Class
+    
+    <System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://schemas.microsoft.com/MSNSearch/2005/09/fex"),  _
+     System.Diagnostics.DebuggerStepThrough()>  _
+    Public Class Result
+        
+        Private titleField As String
+        
+        Private phoneField As String
+        
+        Private addressField As Address
+        
+        Private locationField As Location
+        
+        Public Property Title() As String
+            Get
+                Return Me.titleField
+            End Get
+            Set
+                Me.titleField = value
+            End Set
+        End Property
+        
+        Public Property Phone() As String
+            Get
+                Return Me.phoneField
+            End Get
+            Set
+                Me.phoneField = value
+            End Set
+        End Property
+        
+        Public Property Address() As Address
+            Get
+                Return Me.addressField
+            End Get
+            Set
+                Me.addressField = value
+            End Set
+        End Property
+        
+        Public Property Location() As Location
+            Get
+                Return Me.locationField
+            End Get
+            Set
+                Me.locationField = value
+            End Set
+        End Property
+    End Class
+    
+    <System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://schemas.microsoft.com/MSNSearch/2005/09/fex")>  _
+    Public Enum SourceType
+        
+        Web
+        
+        PhoneBook
+    End Enum
+    
+    <System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://schemas.microsoft.com/MSNSearch/2005/09/fex")>  _
+    Public Enum SortByType
+        
+        [Default]
+        
+        Distance
+    End Enum
+    
+    <System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://schemas.microsoft.com/MSNSearch/2005/09/fex")>  _
+    Public Enum SafeSearchOptions
+        
+        Moderate
+    End Enum
+    
+    <System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://schemas.microsoft.com/MSNSearch/2005/09/fex")>  _
+    Public Enum SearchFlags
+        
+        None
+    End Enum
+    
+    <System.FlagsAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute(Namespace:="http://schemas.microsoft.com/MSNSearch/2005/09/fex")>  _
+    Public Enum ResultFieldMask
+        
+        Title = 1
+        
+        Description = 2
+        
+        Url = 4
+        
+        Phone = 8
+        
+        Address = 16
+        
+        Location = 32
+    End Enum
+    
+    ''' <summary>
+    ''' SOAP client of the search service. Url is the service's address: set it to another
+    ''' server's address to send the requests there.
+    ''' </summary>
+    <System.ComponentModel.DesignerCategoryAttribute("code"),  _
+     System.Web.Services.WebServiceBindingAttribute([Namespace]:="http://schemas.microsoft.com/MSNSearch/2005/09/fex"),  _
+     System.Diagnostics.DebuggerStepThrough()>  _
+    Public Class MSNSearchService
+        Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
+        
+        Public Sub New()
+            MyBase.New
+            Me.Url = "http://soap.search.msn.com/webservices.asmx"
+        End Sub
+        
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://schemas.microsoft.com/MSNSearch/2005/09/fex/Search", RequestNamespace:="http://schemas.microsoft.com/MSNSearch/2005/09/fex", ResponseNamespace:="http://schemas.microsoft.com/MSNSearch/2005/09/fex", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function Search(ByVal Request As SearchRequest) As <System.Xml.Serialization.XmlElementAttribute("Response")> SearchResponse
+            Dim results() As Object = Me.Invoke("Search", New Object() {Request})
+            Return CType(results(0),SearchResponse)
+        End Function
+    End Class
+    
 End Namespace
