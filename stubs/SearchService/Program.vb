@@ -44,7 +44,7 @@ Module Program
     Function Answer(ByVal request As XElement, ByVal source As XElement, ByVal listings As String()()) As XElement
         Dim query As String = request.Element(Fex + "Query").Value
         Dim location As XElement = request.Element(Fex + "Location")
-        Dim distance As Func(Of String(), Double) = Function(listing) Double.MaxValue
+        Dim distance As Func(Of String(), Double) = Nothing
         Dim radius As Double = 0
         If location IsNot Nothing Then
             Dim latitude As Double = XmlConvert.ToDouble(location.Element(Fex + "Latitude").Value)

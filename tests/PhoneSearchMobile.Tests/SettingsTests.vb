@@ -23,8 +23,9 @@ Public Class SettingsTests
         Using form As PhoneSearchMobileForm = OpenForm()
             AnswerDialog(Sub(dialog) FillDialog(dialog, "Home", "10", "20", True, ""), True)
             form.Menu.MenuItems(1).PerformClick()
-            Assert.True(ReadSettings().EnableGPS)
-            Assert.Equal("", ReadSettings().ComPort)
+            Dim saved As LocationSettings = ReadSettings()
+            Assert.True(saved.EnableGPS)
+            Assert.Equal("", saved.ComPort)
             Assert.Equal("0,0", Find(Of TextBox)(form, "txtCoodrinates").Text)
         End Using
     End Sub
