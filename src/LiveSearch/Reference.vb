@@ -593,10 +593,9 @@ Namespace LiveSearch
         
         ''' <summary>
         ''' The serializer leaves SortBy out of the XML whenever its value equals this attribute's
-        ''' default. That value is therefore never sent explicitly. The field initializer above is a
-        ''' separate setting and does not change this.
+        ''' default, SortByType.Default, the same as the field initializer above; Distance is sent.
         ''' </summary>
-        <System.ComponentModel.DefaultValueAttribute(1)>  _
+        <System.ComponentModel.DefaultValueAttribute(SortByType.[Default])>  _
         Public Property SortBy() As SortByType
             Get
                 Return Me.sortByField

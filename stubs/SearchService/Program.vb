@@ -39,7 +39,7 @@ Module Program
     ''' <summary>
     ''' Listings whose title holds the query, ignoring case; with a Radius above 0 only those within
     ''' Radius miles of the request's Location, and those without coordinates after them; sorted
-    ''' by distance when SortBy is Distance or left out; then Offset and Count, Total counted before.
+    ''' by distance when SortBy is Distance; then Offset and Count, Total counted before.
     ''' </summary>
     Function Answer(ByVal request As XElement, ByVal source As XElement, ByVal listings As String()()) As XElement
         Dim query As String = request.Element(Fex + "Query").Value
@@ -57,7 +57,7 @@ Module Program
             matches = matches.Where(Function(listing) distance(listing) <= radius OrElse listing(5) = "").OrderBy(Function(listing) listing(5) = "")
         End If
         Dim sortBy As XElement = source.Element(Fex + "SortBy")
-        If location IsNot Nothing AndAlso (sortBy Is Nothing OrElse sortBy.Value = "Distance") Then
+        If location IsNot Nothing AndAlso sortBy IsNot Nothing AndAlso sortBy.Value = "Distance" Then
             matches = matches.OrderBy(distance)
         End If
         Dim fields() As String = source.Element(Fex + "ResultFields").Value.Split(" "c)
