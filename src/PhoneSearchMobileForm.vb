@@ -153,7 +153,7 @@ Public Class PhoneSearchMobileForm
             ' Relies on SelectedIndex matching the position in ResultList.
             txtPhone.Text = ResultList(lstResults.SelectedIndex).Phone
             txtAddress.Text = ResultList(lstResults.SelectedIndex).Address.AddressLine
-            txtState.Text = ResultList(lstResults.SelectedIndex).Address.CountryRegion
+            txtState.Text = ResultList(lstResults.SelectedIndex).Address.Subdivision
             txtCity.Text = ResultList(lstResults.SelectedIndex).Address.PrimaryCity
             Dim location As Location = ResultList(lstResults.SelectedIndex).Location
             ' A result may have no Location; the location box then stays empty from ClearDetails.

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Stand-in for the phone-book search web service, which can't be had here: a small SOAP server
 ''' on 127.0.0.1 that answers MSNSearchService.Search from listings.txt beside it (a line a
-''' listing: title|phone|address line|city|country/region|latitude|longitude, the coordinates
+''' listing: title|phone|address line|city|state|country/region|latitude|longitude, the coordinates
 ''' left empty where a listing has none).
 ''' Usage: mono SearchService.exe PORT, then set MSNSearchService.Url to http://127.0.0.1:PORT/
 ''' </summary>
@@ -50,11 +50,11 @@ Module Program
             Dim latitude As Double = XmlConvert.ToDouble(location.Element(Fex + "Latitude").Value)
             Dim longitude As Double = XmlConvert.ToDouble(location.Element(Fex + "Longitude").Value)
             radius = XmlConvert.ToDouble(location.Element(Fex + "Radius").Value)
-            distance = Function(listing) If(listing(5) = "", Double.MaxValue, Miles(latitude, longitude, Val(listing(5)), Val(listing(6))))
+            distance = Function(listing) If(listing(6) = "", Double.MaxValue, Miles(latitude, longitude, Val(listing(6)), Val(listing(7))))
         End If
         Dim matches As IEnumerable(Of String()) = listings.Where(Function(listing) listing(0).IndexOf(query, StringComparison.OrdinalIgnoreCase) >= 0)
         If radius > 0 Then
-            matches = matches.Where(Function(listing) distance(listing) <= radius OrElse listing(5) = "").OrderBy(Function(listing) listing(5) = "")
+            matches = matches.Where(Function(listing) distance(listing) <= radius OrElse listing(6) = "").OrderBy(Function(listing) listing(6) = "")
         End If
         Dim sortBy As XElement = source.Element(Fex + "SortBy")
         If location IsNot Nothing AndAlso sortBy IsNot Nothing AndAlso sortBy.Value = "Distance" Then
@@ -66,9 +66,10 @@ Module Program
                 If(fields.Contains("Title"), New XElement(Fex + "Title", listing(0)), Nothing),
                 If(fields.Contains("Phone"), New XElement(Fex + "Phone", listing(1)), Nothing),
                 If(fields.Contains("Address"), New XElement(Fex + "Address", New XElement(Fex + "AddressLine", listing(2)),
-                    New XElement(Fex + "PrimaryCity", listing(3)), New XElement(Fex + "CountryRegion", listing(4))), Nothing),
-                If(fields.Contains("Location") AndAlso listing(5) <> "", New XElement(Fex + "Location",
-                    New XElement(Fex + "Latitude", listing(5)), New XElement(Fex + "Longitude", listing(6))), Nothing)))
+                    New XElement(Fex + "PrimaryCity", listing(3)), New XElement(Fex + "Subdivision", listing(4)),
+                    New XElement(Fex + "CountryRegion", listing(5))), Nothing),
+                If(fields.Contains("Location") AndAlso listing(6) <> "", New XElement(Fex + "Location",
+                    New XElement(Fex + "Latitude", listing(6)), New XElement(Fex + "Longitude", listing(7))), Nothing)))
         Return New XElement(Fex + "SourceResponse", source.Element(Fex + "Source"), source.Element(Fex + "Offset"),
             New XElement(Fex + "Total", matches.Count()), New XElement(Fex + "Results", results))
     End Function

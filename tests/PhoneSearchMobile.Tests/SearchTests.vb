@@ -37,9 +37,9 @@ Public Class SearchTests
             Dim list As ListBox = Find(Of ListBox)(form, "lstResults")
             Assert.Equal({"Peachtree Pizza", "Midtown Pizza Kitchen", "Decatur Pizza House", "Pizza Delivery Line"}, list.Items.Cast(Of String)())
             list.SelectedIndex = 0
-            Assert.Equal({"404-555-0101", "100 Peachtree St NW", "United States", "Atlanta", " 33.758, -84.388  (0.90 Miles)"}, Details(form))
+            Assert.Equal({"404-555-0101", "100 Peachtree St NW", "GA", "Atlanta", " 33.758, -84.388  (0.90 Miles)"}, Details(form))
             list.SelectedIndex = 2
-            Assert.Equal({"404-555-0103", "123 E Ponce de Leon Ave", "United States", "Decatur", " 33.7748, -84.2963  (5.78 Miles)"}, Details(form))
+            Assert.Equal({"404-555-0103", "123 E Ponce de Leon Ave", "GA", "Decatur", " 33.7748, -84.2963  (5.78 Miles)"}, Details(form))
         End Using
     End Sub
 
@@ -50,7 +50,7 @@ Public Class SearchTests
             Dim list As ListBox = Find(Of ListBox)(form, "lstResults")
             list.SelectedIndex = 0
             list.SelectedIndex = 3
-            Assert.Equal({"800-555-0105", "PO Box 12", "United States", "Atlanta", ""}, Details(form))
+            Assert.Equal({"800-555-0105", "PO Box 12", "GA", "Atlanta", ""}, Details(form))
         End Using
     End Sub
 
