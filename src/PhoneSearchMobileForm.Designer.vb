@@ -33,7 +33,7 @@ Partial Class PhoneSearchMobileForm
     Friend WithEvents MenuItemExit As System.Windows.Forms.MenuItem
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents txtCoodrinates As System.Windows.Forms.TextBox
+    Friend WithEvents txtCoordinates As System.Windows.Forms.TextBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
 
     'NOTE: The following procedure is required by the Windows Form Designer
@@ -46,7 +46,7 @@ Partial Class PhoneSearchMobileForm
         Me.miSettings = New System.Windows.Forms.MenuItem()
         Me.searchTabControl = New System.Windows.Forms.TabControl()
         Me.tabSearch = New System.Windows.Forms.TabPage()
-        Me.txtCoodrinates = New System.Windows.Forms.TextBox()
+        Me.txtCoordinates = New System.Windows.Forms.TextBox()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.cmdSearch = New System.Windows.Forms.Button()
         Me.txtName = New System.Windows.Forms.TextBox()
@@ -104,7 +104,7 @@ Partial Class PhoneSearchMobileForm
         '
         'tabSearch
         '
-        Me.tabSearch.Controls.Add(Me.txtCoodrinates)
+        Me.tabSearch.Controls.Add(Me.txtCoordinates)
         Me.tabSearch.Controls.Add(Me.Label2)
         Me.tabSearch.Controls.Add(Me.cmdSearch)
         Me.tabSearch.Controls.Add(Me.txtName)
@@ -114,13 +114,13 @@ Partial Class PhoneSearchMobileForm
         Me.tabSearch.Size = New System.Drawing.Size(240, 162)
         Me.tabSearch.Text = "Search"
         '
-        'txtCoodrinates
+        'txtCoordinates
         '
-        Me.txtCoodrinates.Location = New System.Drawing.Point(74, 95)
-        Me.txtCoodrinates.Name = "txtCoodrinates"
-        Me.txtCoodrinates.Size = New System.Drawing.Size(141, 21)
-        Me.txtCoodrinates.TabIndex = 8
-        Me.txtCoodrinates.Text = "0,0"
+        Me.txtCoordinates.Location = New System.Drawing.Point(74, 95)
+        Me.txtCoordinates.Name = "txtCoordinates"
+        Me.txtCoordinates.Size = New System.Drawing.Size(141, 21)
+        Me.txtCoordinates.TabIndex = 8
+        Me.txtCoordinates.Text = "0,0"
         '
         'Label2
         '

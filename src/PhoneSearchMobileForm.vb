@@ -107,7 +107,7 @@ Public Class PhoneSearchMobileForm
     Private Sub UpdateCoordinateDisplay()
         ' Shown as (longitude,latitude), the reverse of the latitude, longitude order used for
         ' results.
-        txtCoodrinates.Text = String.Format("({0},{1})", currentLocation.Longitude, currentLocation.Latitude)
+        txtCoordinates.Text = String.Format("({0},{1})", currentLocation.Longitude, currentLocation.Latitude)
     End Sub
 
     Public Function BeginMonitorGps(ByVal comPortName As String) As Boolean

@@ -8,7 +8,7 @@ Public Class GpsTests
         Dim port As String = StartReceiver(FixSouthWest, GgaWithoutFix, RmcSentence, FixNorthEast, FixLater)
         Using form As PhoneSearchMobileForm = OpenForm()
             Assert.True(form.BeginMonitorGps(port))
-            Dim coordinates As TextBox = Find(Of TextBox)(form, "txtCoodrinates")
+            Dim coordinates As TextBox = Find(Of TextBox)(form, "txtCoordinates")
             Dim shown As New List(Of String)
             WaitFor(Function()
                         If coordinates.Text <> "0,0" AndAlso (shown.Count = 0 OrElse shown.Last() <> coordinates.Text) Then shown.Add(coordinates.Text)

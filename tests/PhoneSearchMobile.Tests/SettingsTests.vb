@@ -26,7 +26,7 @@ Public Class SettingsTests
             Dim saved As LocationSettings = ReadSettings()
             Assert.True(saved.EnableGPS)
             Assert.Equal("", saved.ComPort)
-            Assert.Equal("0,0", Find(Of TextBox)(form, "txtCoodrinates").Text)
+            Assert.Equal("0,0", Find(Of TextBox)(form, "txtCoordinates").Text)
         End Using
     End Sub
 End Class

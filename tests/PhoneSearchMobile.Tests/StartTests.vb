@@ -37,8 +37,8 @@ Public Class StartTests
     <Fact>
     Public Sub SavedGpsStartsAndExitClosesTheWindowAndStopsIt()
         Dim form As PhoneSearchMobileForm = OpenForm(47.6062, -122.3321, StartReceiver(FixSouthWest, FixNorthEast, FixLater))
-        WaitFor(Function() Find(Of TextBox)(form, "txtCoodrinates").Text <> "0,0", 5)
-        Assert.Equal("(-70.5,-33.75)", Find(Of TextBox)(form, "txtCoodrinates").Text)
+        WaitFor(Function() Find(Of TextBox)(form, "txtCoordinates").Text <> "0,0", 5)
+        Assert.Equal("(-70.5,-33.75)", Find(Of TextBox)(form, "txtCoordinates").Text)
         form.Menu.MenuItems(0).MenuItems(0).PerformClick()
         Assert.True(form.IsDisposed)
         Dim reader As Reflection.PropertyInfo = GetType(PhoneSearchMobileForm).GetProperty("gpsReader", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
